@@ -391,7 +391,7 @@ Public Class CodeAnalyzer
     Private Sub AnalyzeSources(ByRef BlocksToCheck As ArrayList, ByRef FileNames As ArrayList, ByRef ProgramInfo As ProgInfo)
         Dim tempBlock As BlockName
         Dim tempSysFunctionCall As BlockName
-        Dim tempSysFunctionCallCodeLine As String
+        Dim tempSysFunctionCallCodeLine As String = ""
         Dim blockKnowHowProtection As Boolean = False
 
         Dim actBlock As BlockName
@@ -429,96 +429,97 @@ Public Class CodeAnalyzer
                     actBlock = CType(BlocksToCheck.Item(count), BlockName)
                     ' open file
                     inputReader = New StreamReader(CType(FileNames.Item(count), String), System.Text.Encoding.GetEncoding(1252))
+                    Try
+                        ' ***** read 1st line *****
+                        ' "BEGIN"-comand found ?
+                        ' no => read next line
+                        beginFound = False
+                        ' lineCounter counts every line of the file, including those before BEGIN
+                        ' and comment lines. Reported numbers are therefore 1-based line numbers
+                        ' of the generated source.
+                        lineCounter = 0
+                        ' prevLine takes tempLine as the previous pass left it. After a code line
+                        ' it therefore holds the stripped statement, which the anchored regexes in
+                        ' CheckLine need. Nothing resets tempLine or prevLine between files, so
+                        ' the first line of a file sees the last line of the file before.
+                        Do
+                            ' save previous code line
+                            If Not tempLine Is Nothing Then prevLine = tempLine
+                            ' read next line
+                            tempLine = inputReader.ReadLine()
+                            ' exit if EOF
+                            If tempLine Is Nothing Then Exit Do
 
-                    ' ***** read 1st line *****
-                    ' "BEGIN"-comand found ?
-                    ' no => read next line
-                    beginFound = False
-                    ' lineCounter counts every line of the file, including those before BEGIN
-                    ' and comment lines. Reported numbers are therefore 1-based line numbers
-                    ' of the generated source.
-                    lineCounter = 0
-                    ' prevLine takes tempLine as the previous pass left it. After a code line
-                    ' it therefore holds the stripped statement, which the anchored regexes in
-                    ' CheckLine need. Nothing resets tempLine or prevLine between files, so
-                    ' the first line of a file sees the last line of the file before.
-                    Do
-                        ' save previous code line
-                        If Not tempLine Is Nothing Then prevLine = tempLine
-                        ' read next line
-                        tempLine = inputReader.ReadLine()
-                        ' exit if EOF
-                        If tempLine Is Nothing Then Exit Do
+                            lineCounter = lineCounter + 1
 
-                        lineCounter = lineCounter + 1
+                            ' look for first line (BEGIN)
+                            If tempLine = "BEGIN" Then beginFound = True
 
-                        ' look for first line (BEGIN)
-                        If tempLine = "BEGIN" Then beginFound = True
+                            ' beginFound is set in the same pass, so the BEGIN line itself goes to
+                            ' CheckLine. Lines before it, and lines starting with "//", are not
+                            ' checked.
+                            If beginFound And Not tempLine.StartsWith("//") Then
 
-                        ' beginFound is set in the same pass, so the BEGIN line itself goes to
-                        ' CheckLine. Lines before it, and lines starting with "//", are not
-                        ' checked.
-                        If beginFound And Not tempLine.StartsWith("//") Then
+                                ' A ":" within the first five characters marks a jump label, which
+                                ' is the text before it: "M001: U E 0.0" gives "M001". orgLine
+                                ' keeps the unmodified line for the report.
+                                orgLine = tempLine
 
-                            ' A ":" within the first five characters marks a jump label, which
-                            ' is the text before it: "M001: U E 0.0" gives "M001". orgLine
-                            ' keeps the unmodified line for the report.
-                            orgLine = tempLine
-
-                            ' ***** jump labels *****
-                            ' search for ":"
-                            index = Mid(tempLine, 1, 5).IndexOf(":")
-                            ' found jump label ?
-                            If index >= 0 And index <= 4 Then
-                                ' yes => save label to jump
-                                jumpLabel = Mid(tempLine, 1, index)
-                            Else
-                                ' no => set label to jump to null
-                                jumpLabel = Nothing
-                            End If
-
-                            ' delete comments
-                            ' first search for start of comment
-                            index = tempLine.IndexOf("//")
-
-                            ' comments found ?
-                            If index <> -1 Then
-                                ' yes => delete comments
-                                tempComment = Mid(tempLine, index + 1)
-                                ' Only the text before "//" is kept, and ";" is searched
-                                ' afterwards, so a ";" inside a comment does not end the
-                                ' statement.
-                                tempLine = Mid(tempLine, 1, index)
-                            End If
-                            ' second search for end of line
-                            index = tempLine.IndexOf(";")
-                            ' Mid(..., 7) below drops the first six characters, the label
-                            ' field, so the statement must start at column 7. "M001: U E 0.0"
-                            ' and six spaces followed by "U E 0.0" both give "U E 0.0". A line
-                            ' shorter than seven characters gives "".
-                            If index <> -1 Then ' end of line
-                                tempLine = Mid(tempLine, 1, index)
-                            End If
-
-                            ' delete leading spaces
-                            tempLine = Mid(tempLine, 7)
-
-                            ' save line for check
-                            CheckLine(tempLine, ProgramInfo, actBlock, tempSysFunctionCall, tempSysFunctionCallCodeLine, lineCounter, orgLine, prevLine, jumpLabel)
-
-                        ElseIf tempLine = "UNLINKED" Then
-                            ' end of code, unlinked symbols at the end ?
-                            For Each tempBlock In m_SysFunctions
-                                If tempBlock.Absolute = "SFC20" Then
-                                    ProgramInfo.BlockInfos.Add(CreateBlockInfo(actBlock.Block, 0, Nothing, CreateBlockInfo_Problem.SFC20linked, CreateBlockInfo_ProblemLevel.PL2))
-                                    Exit For
+                                ' ***** jump labels *****
+                                ' search for ":"
+                                index = Mid(tempLine, 1, 5).IndexOf(":")
+                                ' found jump label ?
+                                If index >= 0 And index <= 4 Then
+                                    ' yes => save label to jump
+                                    jumpLabel = Mid(tempLine, 1, index)
+                                Else
+                                    ' no => set label to jump to null
+                                    jumpLabel = Nothing
                                 End If
-                            Next tempBlock
-                        End If
-                    Loop While tempLine IsNot Nothing
 
-                    ' close file
-                    inputReader.Close()
+                                ' delete comments
+                                ' first search for start of comment
+                                index = tempLine.IndexOf("//")
+
+                                ' comments found ?
+                                If index <> -1 Then
+                                    ' yes => delete comments
+                                    tempComment = Mid(tempLine, index + 1)
+                                    ' Only the text before "//" is kept, and ";" is searched
+                                    ' afterwards, so a ";" inside a comment does not end the
+                                    ' statement.
+                                    tempLine = Mid(tempLine, 1, index)
+                                End If
+                                ' second search for end of line
+                                index = tempLine.IndexOf(";")
+                                ' Mid(..., 7) below drops the first six characters, the label
+                                ' field, so the statement must start at column 7. "M001: U E 0.0"
+                                ' and six spaces followed by "U E 0.0" both give "U E 0.0". A line
+                                ' shorter than seven characters gives "".
+                                If index <> -1 Then ' end of line
+                                    tempLine = Mid(tempLine, 1, index)
+                                End If
+
+                                ' delete leading spaces
+                                tempLine = Mid(tempLine, 7)
+
+                                ' save line for check
+                                CheckLine(tempLine, ProgramInfo, actBlock, tempSysFunctionCall, tempSysFunctionCallCodeLine, lineCounter, orgLine, prevLine, jumpLabel)
+
+                            ElseIf tempLine = "UNLINKED" Then
+                                ' end of code, unlinked symbols at the end ?
+                                For Each tempBlock In m_SysFunctions
+                                    If tempBlock.Absolute = "SFC20" Then
+                                        ProgramInfo.BlockInfos.Add(CreateBlockInfo(actBlock.Block, 0, Nothing, CreateBlockInfo_Problem.SFC20linked, CreateBlockInfo_ProblemLevel.PL2))
+                                        Exit For
+                                    End If
+                                Next tempBlock
+                            End If
+                        Loop While tempLine IsNot Nothing
+                    Finally
+                        ' close file
+                        inputReader.Close()
+                    End Try
             End Select
         Next count
 

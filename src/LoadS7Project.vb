@@ -172,9 +172,9 @@ Public Class LoadS7Project
         item.ImageIndex = 18
         item.Tag = program
         ' Removes the project name and its backslash from the logical path, e.g.
-        ' "Plant\Station1\CPU" in project "Plant" becomes "Station1\CPU". Replace removes every
-        ' occurrence, not only a leading one.
-        item.SubItems.Add(Replace(program.Module.LogPath, STEP7Project.Name & "\", ""))
+        ' "Plant\Station1\CPU" in project "Plant" becomes "Station1\CPU". Only the leading
+        ' occurrence is removed.
+        item.SubItems.Add(Replace(program.Module.LogPath, STEP7Project.Name & "\", "", 1, 1))
         m_ProgramListView.Items.Add(item)
       End If
     Next
@@ -317,8 +317,9 @@ Public Class LoadS7Project
             nodePrograms.Text = [Module].Name
             AddTreeViewNode(nodePrograms, ParentDeviceNode, 6)
             ' A program node belongs to this CPU when its module has the same LogPath. Nodes
-            ' without a Tag, such as station nodes, are skipped. Tag is accessed late-bound.
-            For Each nodeProgram In m_RootNodeProject.Nodes
+            ' without a Tag, such as station nodes, are skipped. Tag is accessed late-bound. The
+            ' nodes are looped over as a copy, as matching ones are removed from the root.
+            For Each nodeProgram In New ArrayList(m_RootNodeProject.Nodes)
               If (Not nodeProgram.Tag Is Nothing) Then
                 If (Not nodeProgram.Tag.Module Is Nothing) Then
                   If (nodeProgram.Tag.Module.LogPath = [Module].LogPath) Then

@@ -12,7 +12,7 @@ Public Class CheckerTests
         Dim tree As New TreeView, list As New ListView
         Call New LoadS7Project().LoadProject(TestProject(), tree, list, NewStatusBar())
 
-        Assert.Equal("TestPlant(Station 416(CPU 416-2(Other)), Station 318(CPU 318-2(Main)), Station 318 B(CPU 318-2(backup)))", TreeText(tree.Nodes(0)))
+        Assert.Equal("TestPlant(Station 416(CPU 416-2(Other, Other 2)), Station 318(CPU 318-2(Main)), Station 318 B(CPU 318-2(backup)))", TreeText(tree.Nodes(0)))
         Assert.Equal({"backup: Station 318 B\CPU 318-2", "Main: Station 318\CPU 318-2"}, list.Items.Cast(Of ListViewItem)().Select(Function(item) item.Text & ": " & item.SubItems(1).Text))
     End Sub
 
