@@ -21,7 +21,7 @@ Public Class HtmlConverter
   ''' Always returns True. A failure to create the folder or save a file surfaces as an exception.
   ''' HtmlFiles is replaced by a new list with one HtmlResult per program, in input order.
   ''' </summary>
-  Public Function ContertToHtml(ByRef ProgramAnalysisResult As ArrayList, ByRef HtmlFiles As ArrayList, ByVal ProjectName As String) As Boolean
+  Public Function ConvertToHtml(ByRef ProgramAnalysisResult As ArrayList, ByRef HtmlFiles As ArrayList, ByVal ProjectName As String) As Boolean
     m_HtmlFiles = New ArrayList
     For Each item As CodeAnalyzer.ProgInfo In ProgramAnalysisResult
       Dim AddLink, BodyNode As Xml.XmlElement

@@ -67,7 +67,7 @@ Public Class MainForm
     ''' </summary>
     Private Sub AnalysisDone(ByVal Results As ArrayList)
         If Results IsNot Nothing Then
-            m_Converter.ContertToHtml(Results, m_Reports, m_Project.Name)
+            m_Converter.ConvertToHtml(Results, m_Reports, m_Project.Name)
             lstReports.Items.Clear()
             For Each report As HtmlConverter.HtmlResult In m_Reports
                 lstReports.Items.Add(report.FileTitle)

@@ -55,10 +55,10 @@ Public Class CheckerTests
     End Sub
 
     <Fact>
-    Public Sub ContertToHtmlWritesAReportPerProgram()
+    Public Sub ConvertToHtmlWritesAReportPerProgram()
         Dim results = Check(TestProject(), "Main", "Other")
         Dim files As ArrayList = Nothing
-        Assert.True(New HtmlConverter(Strings).ContertToHtml(results, files, "TestPlant"))
+        Assert.True(New HtmlConverter(Strings).ConvertToHtml(results, files, "TestPlant"))
 
         Assert.Equal({"Other", "Main"}, files.Cast(Of HtmlConverter.HtmlResult)().Select(Function(file) file.FileTitle))
         Dim main As New XmlDocument, other As New XmlDocument
