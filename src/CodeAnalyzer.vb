@@ -268,28 +268,28 @@ Public Class CodeAnalyzer
         Dim ProgressMax As Integer
         Dim ProgressValue As Integer
         Dim ProgressMin As Integer
-        Dim HtmlFiles As New ArrayList
-        Dim temp As String
+        Dim FileNames As New ArrayList
+        Dim statusText As String
 
         'save status
-        temp = m_StatusBar.StatusText
+        statusText = m_StatusBar.StatusText
         ProgressValue = m_StatusBar.ProgressValue
         ProgressMax = m_StatusBar.ProgressMax
         ProgressMin = m_StatusBar.ProgressMin
 
         ' Progressbar increments
-        m_StatusBar.StatusText = temp
+        m_StatusBar.StatusText = statusText
         ' One increment per exported block in CreateSources, plus one before the analysis.
         m_StatusBar.ProgressMax = m_BlocksToCheck.Count + 1
         m_StatusBar.ProgressValue = 0
 
         ' create sources
-        CreateSources(m_BlocksToCheck, HtmlFiles, temp)
-        m_StatusBar.StatusText = temp & " (" & strAnalyzing & "...)"
+        CreateSources(m_BlocksToCheck, FileNames, statusText)
+        m_StatusBar.StatusText = statusText & " (" & strAnalyzing & "...)"
         m_StatusBar.Increment()
 
         ' analyze sources
-        AnalyzeSources(m_BlocksToCheck, HtmlFiles, ProgInfo)
+        AnalyzeSources(m_BlocksToCheck, FileNames, ProgInfo)
 
         ' delete Source Files
         DeleteSourceFiles()
@@ -866,6 +866,6 @@ Public Class CodeAnalyzer
     ''' <summary>
     ''' Receives the list of ProgInfo values, or Nothing when the run failed or was cancelled.
     ''' </summary>
-    Public Delegate Sub GetSysFunctionsCallback(ByVal HtmlFiles As ArrayList)
+    Public Delegate Sub GetSysFunctionsCallback(ByVal Results As ArrayList)
 
 End Class

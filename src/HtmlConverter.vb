@@ -26,7 +26,7 @@ Public Class HtmlConverter
     For Each item As CodeAnalyzer.ProgInfo In ProgramAnalysisResult
       Dim AddLink, BodyNode As Xml.XmlElement
       Dim FilePathName As String
-      Dim HeadNode, MetaTagContent As Xml.XmlElement
+      Dim HeadNode, FAQNode As Xml.XmlElement
       ' Reset for each program because AddResults sets it whenever an entry with ID 25 is present.
       m_KnowHowProtect = False
       m_HtmlResult = New HtmlResult
@@ -65,8 +65,8 @@ Public Class HtmlConverter
       End If
       ' Must follow AddResults, which is what sets m_KnowHowProtect.
       AddKnowHowProt(BodyNode)
-      MetaTagContent = CreateNode("p", strFAQ, BodyNode)
-      AddLink = CreateNode("a", strFAQLink, MetaTagContent)
+      FAQNode = CreateNode("p", strFAQ, BodyNode)
+      AddLink = CreateNode("a", strFAQLink, FAQNode)
       AddLink.SetAttribute("href", strFAQLink)
       AddLink.SetAttribute("target", "_blank")
 

@@ -30,7 +30,7 @@ Public Class LoadS7Project
   ''' <remarks></remarks>
   Public Sub LoadProject(ByRef STEP7Project As SimaticLib.IS7Project, ByRef ProjectTree As TreeView, ByRef ProgramList As ListView, ByRef StatusBar As ProgressStatus)
 
-    Dim projectCount As Integer
+    Dim stationCount As Integer
 
     Try
       ' The resource manager is recreated on every call, so the texts are reloaded each time a
@@ -44,12 +44,12 @@ Public Class LoadS7Project
       ' non-null station.
       If (Not StatusBar Is Nothing) Then
         m_StatusBar = StatusBar
-        projectCount = 0
+        stationCount = 0
         If (STEP7Project.Stations.Count > 0) Then
-          projectCount = CInt(STEP7Project.Stations.Count)
+          stationCount = CInt(STEP7Project.Stations.Count)
         End If
         m_StatusBar.Parent.Cursor = Cursors.WaitCursor
-        m_StatusBar.SetValues(strLoadProject & " """ & STEP7Project.Name & """", projectCount, 0)
+        m_StatusBar.SetValues(strLoadProject & " """ & STEP7Project.Name & """", stationCount, 0)
         m_StatusBar.ShowProgress(False)
       End If
       m_ProjectTreeView = ProjectTree
