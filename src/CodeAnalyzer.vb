@@ -398,7 +398,6 @@ Public Class CodeAnalyzer
 
         Dim tempFileName As String
         Dim tempLine As String
-        Dim tempComment As String
         Dim index As Integer
         Dim inputReader As System.IO.StreamReader
         Dim beginFound As Boolean
@@ -428,7 +427,7 @@ Public Class CodeAnalyzer
                     ' save actual block
                     actBlock = CType(BlocksToCheck.Item(count), BlockName)
                     ' open file
-                    inputReader = New StreamReader(CType(FileNames.Item(count), String), System.Text.Encoding.GetEncoding(1252))
+                    inputReader = New StreamReader(tempFileName, System.Text.Encoding.GetEncoding(1252))
                     Try
                         ' ***** read 1st line *****
                         ' "BEGIN"-comand found ?
@@ -484,7 +483,6 @@ Public Class CodeAnalyzer
                                 ' comments found ?
                                 If index <> -1 Then
                                     ' yes => delete comments
-                                    tempComment = Mid(tempLine, index + 1)
                                     ' Only the text before "//" is kept, and ";" is searched
                                     ' afterwards, so a ";" inside a comment does not end the
                                     ' statement.
@@ -623,7 +621,6 @@ Public Class CodeAnalyzer
     ''' </summary>
     Private Function GetSystemFunctionBlock(ByVal Line As String) As BlockName
         Dim result As BlockName
-        Dim tempArrayList As Object
         Dim tempSearchString As String
         Dim tempBlock As BlockName
 
@@ -639,8 +636,7 @@ Public Class CodeAnalyzer
             tempSearchString = Mid(SymbolAbs.Value, 2, SymbolAbs.Value.Length - 2)
 
             'SFB-name searching
-            For Each tempArrayList In m_SysFunctions
-                tempBlock = CType(tempArrayList, BlockName)
+            For Each tempBlock In m_SysFunctions
                 If tempBlock.Symbolic = tempSearchString Then
                     result = tempBlock
                     Exit For
@@ -652,8 +648,7 @@ Public Class CodeAnalyzer
             tempSearchString = Replace(SystemFunctionAbs.Value, " ", "")
 
             'SFB-name searching
-            For Each tempArrayList In m_SysFunctions
-                tempBlock = CType(tempArrayList, BlockName)
+            For Each tempBlock In m_SysFunctions
                 If tempBlock.Absolute = tempSearchString Then
                     result = tempBlock
                     Exit For
