@@ -165,7 +165,7 @@ Public Class HtmlConverter
   ''' <remarks></remarks>
   Private Sub AddResults(ByRef BodyTag As Xml.XmlElement, ByRef ProgResult As CodeAnalyzer.ProgInfo)
     'Create the main table
-    If ProgResult.BlockInfos.Count = 1 And CType(ProgResult.BlockInfos.Item(0), CodeAnalyzer.BlockInfo).ProblemID = 25 Then
+    If ProgResult.BlockInfos.Count = 1 And CType(ProgResult.BlockInfos.Item(0), CodeAnalyzer.BlockInfo).ProblemID = CreateBlockInfo_Problem.KnowHowProtection Then
       CreateNode("p", strTestResult & ": " & strNoProblems, BodyTag)
       m_KnowHowProtect = True
     Else
@@ -194,7 +194,7 @@ Public Class HtmlConverter
       ' Create the report entries
       For Each BlockInfoEntry As CodeAnalyzer.BlockInfo In ProgResult.BlockInfos
         ' Entries with ID 25 get no row. They only switch on the note added after the table.
-        If BlockInfoEntry.ProblemID <> 25 Then
+        If BlockInfoEntry.ProblemID <> CreateBlockInfo_Problem.KnowHowProtection Then
           AddBlockInfo(htmlTBody, BlockInfoEntry)
         Else
           m_KnowHowProtect = True
@@ -220,9 +220,9 @@ Public Class HtmlConverter
     htmlColumn.SetAttribute("style", "width:40px")
     ' Level 3 is shown grey and has no legend row. Any other level leaves the cell uncoloured.
     Select Case BlockInfoEntry.ProblemLevel
-      Case 1
+      Case CreateBlockInfo_ProblemLevel.PL1
         htmlColumn.SetAttribute("bgcolor", "#FF0000")
-      Case 2
+      Case CreateBlockInfo_ProblemLevel.PL2
         htmlColumn.SetAttribute("bgcolor", "#FFFF00")
       Case 3
         htmlColumn.SetAttribute("bgcolor", "#808080")
