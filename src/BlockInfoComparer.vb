@@ -1,6 +1,6 @@
 Imports System
 Imports System.Collections
-Imports Siemens.Automation.ServiceSupport.SimaticLib
+Imports SimaticLib
 Imports S7HCOM_XLib
 
 ''' <summary>
